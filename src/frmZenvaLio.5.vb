@@ -90,9 +90,9 @@ Partial Public Class frmZenvaLio
                 sTitle = sTitle.Substring(0, 27) & "..."
             End If
 
-            ' The caption is rebuilt from _sTabCaption0 each time, so chapter names do not pile
-            ' up.
-            Me.tbZenvaLio.TabPages(Me.tbZenvaLio.SelectedIndex).Text = _sTabCaption0 & " - " & sTitle & "  "
+            ' The caption is rebuilt from _sTabCaption1, the search tab's own title, each time, so
+            ' chapter names do not pile up.
+            Me.tbZenvaLio.TabPages(Me.tbZenvaLio.SelectedIndex).Text = _sTabCaption1 & " - " & sTitle & "  "
 
             For Each obj In dt
                 Dim nAyetID As Integer

@@ -403,10 +403,10 @@ Partial Public Class frmZenvaLio
                     Else
                         aAyetArr(j) = aAyetArr(j).Replace("-) ", "-) </b>")
                     End If
-                    ' The Arabic-Latin text starts seven characters after "-) </b>" and runs to
-                    ' the first ";"; the commentary is everything after that ";". A verse with no
+                    ' The Arabic-Latin text starts seven characters after "-) </b>" and stops just
+                    ' before the first ";"; the commentary is everything after that ";". A verse with no
                     ' ";" makes Substring throw.
-                    sAyetArapcaLatin = aAyetArr(j).Substring(aAyetArr(j).IndexOf("-) </b>") + 7, aAyetArr(j).IndexOf(";") - (aAyetArr(j).IndexOf("-) </b>") + 6))
+                    sAyetArapcaLatin = aAyetArr(j).Substring(aAyetArr(j).IndexOf("-) </b>") + 7, aAyetArr(j).IndexOf(";") - (aAyetArr(j).IndexOf("-) </b>") + 7))
                     sAyetCozum = aAyetArr(j).Substring(aAyetArr(j).IndexOf(";") + 1)
 
                     ' Single quotes become backticks so no value holds a quote that would end its

@@ -146,7 +146,7 @@ Public Class PagesTests
                    Assert.Equal({"first1", "first2"}, Anchors(frm))
                    Assert.Contains("background-color: #00CC00"">bilgi</font></a>yi", sHtml)
                    Assert.Contains("Kalp, ışığı aldığında", Page(frm.wbZenvaLioArama))
-                   Assert.Equal("KUR'ÂN-I KERÎM ÇÖZÜMÜ OKUMA - Işık  ", frm.TabPage2.Text)
+                   Assert.Equal("KUR'ÂN-I KERÎM ÇÖZÜMÜ ARAMA - Işık  ", frm.TabPage2.Text)
 
                    frm.rdbOnlyFinded.Checked = True
                    Assert.DoesNotContain("Kalp, ışığı aldığında", Page(frm.wbZenvaLioArama))
@@ -261,7 +261,7 @@ Public Class PagesTests
                    Assert.Equal(frm.btnUp.Left + frm.btnUp.Width + 3, frm.btnDown.Left)
                    Assert.True(frm.Panel3.Width <= 641)
 
-                   GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.tbZenvaLio, {EventArgs.Empty})
+                   Ui.Click(frm.tbZenvaLio)
                    Assert.Same(frm.txtSearch, frm.ActiveControl)
                End Sub)
     End Sub

@@ -10,6 +10,7 @@ Imports ZenvaLio
 Public NotInheritable Class Ui
     Private Shared _oInvoker As Control
     Public Shared ReadOnly Captions As New List(Of String)
+    Public Shared ReadOnly Messages As New List(Of String)
     Public Shared InputAnswer As String = "T"
 
     Private Shared Sub Start()
@@ -58,6 +59,7 @@ Public NotInheritable Class Ui
             frm.tmrChekXML.Enabled = False
         End If
         Captions.Clear()
+        Messages.Clear()
         Return frm
     End Function
 
@@ -77,6 +79,13 @@ Public NotInheritable Class Ui
     End Sub
 
     ''' <summary>
+    ''' Raises a click on a control, as the mouse does; this also reaches the hidden buttons.
+    ''' </summary>
+    Public Shared Sub Click(ByVal oControl As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oControl, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
     ''' Lets the message loop run until bDone holds, for at most five seconds.
     ''' </summary>
     Public Shared Sub WaitFor(ByVal bDone As Func(Of Boolean))
@@ -91,6 +100,7 @@ Public NotInheritable Class Ui
         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList
             If oForm.GetType.Name = "MessageBoxForm" Then
                 Captions.Add(oForm.Text)
+                Messages.Add(CStr(oForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oForm)))
                 oForm.Close()
             ElseIf oForm.GetType Is GetType(Form) AndAlso oForm.AcceptButton IsNot Nothing Then
                 Captions.Add(oForm.Text)
