@@ -102,13 +102,11 @@ Namespace Global.System.Data.OleDb
         ''' </summary>
         Public Function ExecuteReader() As DbDataReader
             Dim oTable As New DataTable
-            SyncLock _oConn
-                Using oCmd As SqliteCommand = _oConn.CreateCommand(_sSQL, Parameters.Values)
-                    Using oReader As SqliteDataReader = oCmd.ExecuteReader()
-                        oTable.Load(oReader)
-                    End Using
+            Using oCmd As SqliteCommand = _oConn.CreateCommand(_sSQL, Parameters.Values)
+                Using oReader As SqliteDataReader = oCmd.ExecuteReader()
+                    oTable.Load(oReader)
                 End Using
-            End SyncLock
+            End Using
             Return oTable.CreateDataReader()
         End Function
 
