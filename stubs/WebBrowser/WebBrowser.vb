@@ -128,7 +128,7 @@ Namespace Global.System.Windows.Forms
                     Continue For
                 End If
                 Dim sTag As String = m.Groups(2).Value.ToLowerInvariant
-                If sTag = "br" OrElse (Array.IndexOf({"p", "div", "tr", "table", "hr"}, sTag) > -1 AndAlso sbText.Length > 0 AndAlso Not sbText.ToString.EndsWith(vbCrLf)) Then
+                If sTag = "br" OrElse (Array.IndexOf({"p", "div", "tr", "table", "hr"}, sTag) > -1 AndAlso sbText.Length > 0 AndAlso sbText(sbText.Length - 1) <> ControlChars.Lf) Then
                     sbText.Append(vbCrLf)
                 End If
                 If m.Groups(1).Value = "/" Then
