@@ -9,9 +9,10 @@ Imports System.Text
 Public NotInheritable Class Data
     Implements IDisposable
     Private Shared ReadOnly _sFolder As String = Application.StartupPath
+    Private Shared ReadOnly _sFiles As String() = {"ZenvaLio.ah", "KITAPLAR.mdb"}
 
     Public Sub New()
-        For Each sFile As String In {"ZenvaLio.ah", "KITAPLAR.mdb"}
+        For Each sFile As String In _sFiles
             File.Copy(Path.Combine(_sFolder, sFile), Path.Combine(_sFolder, sFile & ".shipped"), True)
         Next
     End Sub
@@ -34,7 +35,7 @@ Public NotInheritable Class Data
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each sFile As String In {"ZenvaLio.ah", "KITAPLAR.mdb"}
+        For Each sFile As String In _sFiles
             File.Copy(Path.Combine(_sFolder, sFile & ".shipped"), Path.Combine(_sFolder, sFile), True)
         Next
     End Sub
