@@ -93,6 +93,7 @@ Public NotInheritable Class QualaTia
                     Me.ApilicationAction.Refresh()
                     If _drRow("ZenvaLioPass").ToString.Trim <> (_sArapca & _sArapcaLatin & _sKuranCozumu).Trim Then
                         MsgBox("Veritabanı hatalı, lütfen programı tekrar yükleyin!", MsgBoxStyle.Critical, "Veritabanı Hatası")
+                        _oConn.Close()
                         Return False
                     End If
                 End If
@@ -105,17 +106,21 @@ Public NotInheritable Class QualaTia
     Friend Function GetData(ByVal nSureID As Integer, Optional ByVal bOnlySure As Boolean = False, Optional ByVal sSearchText() As String = Nothing, Optional ByVal sSearchWord As String = Nothing) As DataRowCollection
         Try
             Dim _sSelect As String = ""
-            _sSelect = "select ZenvaLioID,ZenvaLioSureAdi,ZenvaLioSureID,ZenvaLioAyetID,ZenvaLioArapca,ZenvaLioArapcaLatin,ZenvaLio,ZenvaLioPass from tbl_ZenvaLio Where ZenvaLio"
+            ' The rows whose commentary holds the search word; chapter 0 takes every chapter, any
+            ' other ID only that one.
+            _sSelect = "select ZenvaLioID,ZenvaLioSureAdi,ZenvaLioSureID,ZenvaLioAyetID,ZenvaLioArapca,ZenvaLioArapcaLatin,ZenvaLio,ZenvaLioPass from tbl_ZenvaLio Where ZenvaLio LIKE ?"
+            If nSureID <> 0 Then _sSelect = _sSelect & " AND ZenvaLioSureID=?"
             Dim _oAdapter As New System.Data.OleDb.OleDbDataAdapter(_sSelect, _oConn)
+            _oAdapter.SelectCommand.Parameters.AddWithValue("@Word", "%" & sSearchWord & "%")
+            If nSureID <> 0 Then _oAdapter.SelectCommand.Parameters.AddWithValue("@SureID", nSureID)
             Dim _ds As New DataSet("tbl_ZenvaLio")
             _oAdapter.Fill(_ds, "tbl_ZenvaLio")
             Dim _dt As DataTable = _ds.Tables("tbl_ZenvaLio")
             Dim _rowQuery As DataRowCollection = _dt.Rows
             Return _rowQuery
         Catch
-            Dim Temp As Object = Nothing
             ' Only error number 5 is handled. A missing data file ends the app, and any other
-            ' cause shows the administrator advice. Every other error returns Nothing.
+            ' cause shows the administrator advice. Every other error is thrown on to the caller.
             If Err.Number = 5 Then
                 If Dir(_strAppPath & "\ZenvaLio.ah") = "" Then
                     MsgBox("Data dosyası bulunamadı.", MsgBoxStyle.Critical, "Data Dosyası")
@@ -127,7 +132,7 @@ Public NotInheritable Class QualaTia
                        "Sorun devam ederse lütfen menüden Hata Bildirim formuna girerek detaylı bildirim yapın.", MsgBoxStyle.Critical, "Yönetici Olarak Çalıştır")
                 End
             End If
-            Return Temp
+            Throw
         End Try
     End Function
 

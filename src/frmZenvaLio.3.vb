@@ -411,11 +411,9 @@ Partial Public Class frmZenvaLio
             Return xDataRowCollection
 
         Catch
-            ' Callers get Nothing for any error that is not ended below.
-            GetData = Nothing
-
             ' Error 5 ends the process. If the data file is missing, a "file not found" message is
-            ' shown first; otherwise the run-as-administrator message is shown.
+            ' shown first; otherwise the run-as-administrator message is shown. Any other error is
+            ' thrown on to the caller.
             If Err.Number = 5 Then 'The database must be opened exclusively
                 If Dir(_strAppPath & "\ZenvaLio.ah") = "" Then 'data dosyası silinmiş
                     MsgBox("Data dosyası bulunamadı.", _
@@ -433,7 +431,7 @@ Partial Public Class frmZenvaLio
                     MsgBoxStyle.Critical, "Yönetici Olarak Çalıştır")
                 End 'The database must be opened exclusively
             End If
-            Exit Function
+            Throw
         End Try
 
     End Function

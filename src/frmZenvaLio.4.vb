@@ -25,7 +25,11 @@ Partial Public Class frmZenvaLio
         wbZenvaLio.Refresh()
         ' The page is built by successive Document.Write calls into this blank document. Tags
         ' opened in one write are closed in later ones, so the writes must keep their order.
+        ' Navigation runs asynchronously, so the writes wait until the blank page has loaded.
         wbZenvaLio.Navigate("about:blank")
+        Do Until wbZenvaLio.ReadyState = WebBrowserReadyState.Complete
+            Application.DoEvents()
+        Loop
 
         'O Sure verisini getir.
         Dim drAHKuranDatas As DataRowCollection = GetData(e.Node.Tag, False, Nothing, Nothing)
@@ -399,13 +403,14 @@ Partial Public Class frmZenvaLio
 
         Do While Not lCurrentPos = -1
             ' Quotes are taken in pairs, and the text between each pair becomes one phrase term;
-            ' for ab "cd ef" gh the phrase is cd ef. An unpaired quote leaves lEnd at -1, and the
-            ' Substring call below then throws.
+            ' for ab "cd ef" gh the phrase is cd ef. An unpaired quote is closed at the end of the
+            ' text, so ab "cd ef takes cd ef as the phrase.
             lCurrentPos = strTemp.IndexOf(""""c, lCurrentPos)
             If lCurrentPos > -1 Then
                 lStart = lCurrentPos
                 lCurrentPos = lCurrentPos + 1
                 lCurrentPos = strTemp.IndexOf(""""c, lCurrentPos)
+                If lCurrentPos = -1 Then strTemp = strTemp & """" : lCurrentPos = strTemp.Length - 1
                 lEnd = lCurrentPos
 
                 ReDim Preserve arrSearchTemp(lArraySize)
@@ -596,6 +601,7 @@ Partial Public Class frmZenvaLio
                 lStart = lCurrentPos
                 lCurrentPos = lCurrentPos + 1
                 lCurrentPos = strTemp.IndexOf(""""c, lCurrentPos)
+                If lCurrentPos = -1 Then strTemp = strTemp & """" : lCurrentPos = strTemp.Length - 1
                 lEnd = lCurrentPos
 
                 ReDim Preserve arrSearchTemp(lArraySize)

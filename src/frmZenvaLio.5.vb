@@ -30,9 +30,13 @@ Partial Public Class frmZenvaLio
 
         sHTML = ""
 
-        ' Load an empty page so the Document.Write calls below build a fresh document.
+        ' Load an empty page so the Document.Write calls below build a fresh document. Navigation
+        ' runs asynchronously, so the writes wait until the blank page has loaded.
         Me.wbZenvaLioArama.Refresh()
         Me.wbZenvaLioArama.Navigate("about:blank")
+        Do Until Me.wbZenvaLioArama.ReadyState = WebBrowserReadyState.Complete
+            Application.DoEvents()
+        Loop
 
         dt = GetData(CInt(e.Node.Tag), False, _strSearchString, Nothing)
 
@@ -49,7 +53,6 @@ Partial Public Class frmZenvaLio
                     "<TITLE>" & dt(0)("ZenvaLioSureAdi") & "</TITLE>" & _
                     "<body><table width=100%><tr><td><div align=""left""><b><font face=""Verdana, Tahoma, Helvetica""  size=""3"">Allâh İlminden Yansımalarla KUR'ÂN-I KERÎM ÇÖZÜMÜ</font></b></div></td><td><div align=""left""><b><font face=""Verdana, Tahoma, Helvetica""  size=""3"">Kemal Demirci</font></b></div></td></tr></table><hr><br>"
             Me.wbZenvaLioArama.Document.Write(sHTML)
-            Me.wbZenvaLioArama.Refresh()
 
             ' A positive chapter ID gets the numbered heading, the optional Arabic name and the
             ' two footnoted opening lines. Other IDs get only a plain title.

@@ -443,7 +443,9 @@ Partial Public Class frmZenvaLio
             Else
                 If rdbOpened.Checked Then 'Eğer cümle geliştirme secilmişse çalıştır
                     nStart = txtSearch.SelectionStart
-                    If nStart > 0 Then
+                    ' Only the last word is completed, so only while the caret is at the end of the
+                    ' text; an edit elsewhere leaves the text and the caret as they are.
+                    If nStart > 0 And nStart = txtSearch.Text.Length Then
                         If nStart >= strSearch.Length Then
                             ' The typed fragment is replaced with the chosen item: "ab rah" with
                             ' the caret at 6 and item "rahman" becomes "ab rahman". Assigning Text

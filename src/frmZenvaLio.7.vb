@@ -87,11 +87,12 @@ Partial Public Class frmZenvaLio
                 lstSearch.Visible = False
             Else
                 ' In append mode the fragment before the caret is replaced by the whole selected
-                ' word and the added tail is selected, so the next key overwrites it.
+                ' word and the added tail is selected, so the next key overwrites it. The last word
+                ' is completed only while the caret is at the end of the text.
                 If rdbOpened.Checked Then
                     u = txtSearchContent.SelectionStart
 
-                    If u > 0 Then
+                    If u > 0 And u = txtSearchContent.Text.Length Then
                         If u >= strAdd.Length Then
                             txtSearchContent.Text = txtSearchContent.Text.Substring(0, u - strAdd.Length) & lstSearch.SelectedItem
                         End If
@@ -142,8 +143,9 @@ Partial Public Class frmZenvaLio
             Dim u As Long
             u = txtSearch.Text.LastIndexOf(" ")
             If u > 0 Then
-                txtSearch.Text = txtSearch.Text.Substring(0, u) & lstSearch.SelectedItem
-                txtSearch.SelectionStart = u
+                ' The space before the last word stays: "ab cd" with "cdef" becomes "ab cdef".
+                txtSearch.Text = txtSearch.Text.Substring(0, u + 1) & lstSearch.SelectedItem
+                txtSearch.SelectionStart = u + 1
                 txtSearch.SelectionLength = Len(txtSearch.Text) - u + Len(lstSearch.SelectedItem)
             Else
                 txtSearch.Text = lstSearch.SelectedItem
@@ -316,7 +318,6 @@ Partial Public Class frmZenvaLio
 
     Private Sub btnLoadNewData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLoadNewData.Click
         Dim sFN As String = _strAppPath & "\AH_PDF\kuran_cozum_lt.html"
-        sFN = "J:\WORKS\Works0003\Progs\ZenvaLio\AH_PDF\KURAN-I KERIM COZUMU 3 loaded.html"
 
         Dim sSplitStr As String = "#"
         Dim aAHCozumuArr As String()
@@ -337,128 +338,134 @@ Partial Public Class frmZenvaLio
         Dim i, j As Integer
 
         _oConn.Open()
+        ' A parse error, such as a verse with no ";", still closes the connection before it
+        ' goes on to the caller.
+        Try
+            ' The staging table is emptied first, so rows from an earlier run never mix with this one.
+            sSQL = "DELETE FROM tbl_ZenvaLioAH "
+            oCmd = New OleDb.OleDbCommand(sSQL, _oConn)
+            oCmd.ExecuteNonQuery()
+            oCmd.Dispose()
 
-        ' The staging table is emptied first, so rows from an earlier run never mix with this one.
-        sSQL = "DELETE FROM tbl_ZenvaLioAH "
-        oCmd = New OleDb.OleDbCommand(sSQL, _oConn)
-        oCmd.ExecuteReader()
-        oCmd.Dispose()
-
-
-        If System.IO.File.Exists(sFN) Then
-            Dim sStreamR As New System.IO.StreamReader(sFN, System.Text.Encoding.Default)
-            sHTMLText = sStreamR.ReadToEnd
-            sStreamR.Close()
-        Else
-            MsgBox("File Does Not Exist")
-        End If
-
-        ' Chapters are separated by "#"; empty pieces are dropped, so consecutive separators add
-        ' no chapter.
-        aAHCozumuArr = sHTMLText.Split(chSplitStr, StringSplitOptions.RemoveEmptyEntries)
-        sAyetArapcaLatin = ""
-        sAyetCozum = ""
-        Dim sAyetCozumAll As String = ""
-        For i = 0 To aAHCozumuArr.Length - 1
-            ' The chapter name lies between the first "£" and the first "<", which must come after
-            ' it: "£Fatiha<p>" gives positions 0 and 7, so Substring(1, 6) is "Fatiha". Chunk
-            ' order sets the chapter number i + 1.
-            sSureAdi = aAHCozumuArr(i).Substring(aAHCozumuArr(i).IndexOf("£") + 1, aAHCozumuArr(i).IndexOf("<") - aAHCozumuArr(i).IndexOf("£") - 1)
-            ' One file per chapter, named by order and name, e.g. "1-Fatiha.html"; an existing
-            ' file is deleted first.
-            sFN = "J:\WORKS\Works0003\Progs\ZenvaLio\AH_PDF\Sureler\" & i + 1 & "-" & sSureAdi & ".html"
 
             If System.IO.File.Exists(sFN) Then
-                System.IO.File.Delete(sFN)
+                Dim sStreamR As New System.IO.StreamReader(sFN, System.Text.Encoding.Default)
+                sHTMLText = sStreamR.ReadToEnd
+                sStreamR.Close()
+            Else
+                MsgBox("File Does Not Exist")
             End If
 
-            Dim oStream As New System.IO.StreamWriter(System.IO.File.Create(sFN), System.Text.Encoding.Default)
-            sCozum = aAHCozumuArr(i).Substring(aAHCozumuArr(i).IndexOf("<"))
-            ' Puts two line breaks before every bold verse marker from 300 down to 1; the same
-            ' text goes to the chapter file and is split into verses below. Markers above 300 are
-            ' left as they are.
-            For j = 300 To 1 Step -1
-                sCozum = sCozum.Replace("<b>" & j & "-) </b>", "<br><br><b>" & j & "-) </b>")
-            Next
+            ' Chapters are separated by "#"; empty pieces are dropped, so consecutive separators add
+            ' no chapter.
+            aAHCozumuArr = sHTMLText.Split(chSplitStr, StringSplitOptions.RemoveEmptyEntries)
+            sAyetArapcaLatin = ""
+            sAyetCozum = ""
+            Dim sAyetCozumAll As String = ""
+            For i = 0 To aAHCozumuArr.Length - 1
+                ' The chapter name lies between the first "£" and the first "<", which must come after
+                ' it: "£Fatiha<p>" gives positions 0 and 7, so Substring(1, 6) is "Fatiha". Chunk
+                ' order sets the chapter number i + 1.
+                sSureAdi = aAHCozumuArr(i).Substring(aAHCozumuArr(i).IndexOf("£") + 1, aAHCozumuArr(i).IndexOf("<") - aAHCozumuArr(i).IndexOf("£") - 1)
+                ' One file per chapter, named by order and name, e.g. "1-Fatiha.html"; an existing
+                ' file is deleted first.
+                sFN = _strAppPath & "\AH_PDF\Sureler\" & i + 1 & "-" & sSureAdi & ".html"
 
-            oStream.Write(sCozum)
-            oStream.Close()
-
-            ' Text before the verse 1 marker is dropped, and each "<br><br>" becomes the split
-            ' character, so every piece is one verse "<b>N-) </b>text;commentary". A "#" inside
-            ' verse text would split it as well.
-            sAyetCozumAll = sCozum.Substring(sCozum.IndexOf("<br><br><b>1"))
-            sAyetCozumAll = sAyetCozumAll.Replace("<br><br>", sSplitStr)
-
-            aAyetArr = sAyetCozumAll.Split(CStr(sSplitStr).ToCharArray(), sAyetCozumAll.Length, StringSplitOptions.RemoveEmptyEntries)
-            For j = 0 To aAyetArr.Length - 1
-                If aAyetArr(j) <> "<b><b></b>" And aAyetArr(j) <> "<b></b>" Then
-                    ' Start 3 and length IndexOf("-)") - 3 are right only when the piece begins
-                    ' with "<b>": "<b>12-) </b>..." gives start 3 and length 2, so "12". Anything
-                    ' else in front breaks the CInt.
-                    nAyetID = CInt(aAyetArr(j).Substring((aAyetArr(j).IndexOf("<b>")) + 3, aAyetArr(j).IndexOf("-)") - 3))
-                    ' When the marker lacks its closing "</b>", it is added so the position lookup
-                    ' below finds "-) </b>".
-                    If aAyetArr(j).IndexOf("-) </b>".ToCharArray) > -1 Then
-                    Else
-                        aAyetArr(j) = aAyetArr(j).Replace("-) ", "-) </b>")
-                    End If
-                    ' The Arabic-Latin text starts seven characters after "-) </b>" and stops just
-                    ' before the first ";"; the commentary is everything after that ";". A verse with no
-                    ' ";" makes Substring throw.
-                    sAyetArapcaLatin = aAyetArr(j).Substring(aAyetArr(j).IndexOf("-) </b>") + 7, aAyetArr(j).IndexOf(";") - (aAyetArr(j).IndexOf("-) </b>") + 7))
-                    sAyetCozum = aAyetArr(j).Substring(aAyetArr(j).IndexOf(";") + 1)
-
-                    ' Single quotes become backticks so no value holds a quote that would end its
-                    ' SQL string literal.
-                    sSQL = "Insert Into tbl_ZenvaLioAH (ZenvaLioSureID,ZenvaLioSureAdi,ZenvaLioAyetID,ZenvaLioArapcaLatin,ZenvaLio) " & _
-                        "Values  (" & i + 1 & ",'" & sSureAdi.Replace("'", "`") & "'," & nAyetID & ",'" & sAyetArapcaLatin.Replace("'", "`") & "','" & sAyetCozum.Replace("'", "`") & "')"
-                    oCmd = New OleDb.OleDbCommand(sSQL, _oConn)
-                    oCmd.ExecuteReader()
-                    oCmd.Dispose()
+                If System.IO.File.Exists(sFN) Then
+                    System.IO.File.Delete(sFN)
                 End If
-            Next j
+
+                Dim oStream As New System.IO.StreamWriter(System.IO.File.Create(sFN), System.Text.Encoding.Default)
+                sCozum = aAHCozumuArr(i).Substring(aAHCozumuArr(i).IndexOf("<"))
+                ' Puts two line breaks before every bold verse marker from 300 down to 1; the same
+                ' text goes to the chapter file and is split into verses below. Markers above 300 are
+                ' left as they are.
+                For j = 300 To 1 Step -1
+                    sCozum = sCozum.Replace("<b>" & j & "-) </b>", "<br><br><b>" & j & "-) </b>")
+                Next
+
+                oStream.Write(sCozum)
+                oStream.Close()
+
+                ' Text before the verse 1 marker is dropped, and each "<br><br>" becomes the split
+                ' character, so every piece is one verse "<b>N-) </b>text;commentary". A "#" inside
+                ' verse text would split it as well.
+                sAyetCozumAll = sCozum.Substring(sCozum.IndexOf("<br><br><b>1"))
+                sAyetCozumAll = sAyetCozumAll.Replace("<br><br>", sSplitStr)
+
+                aAyetArr = sAyetCozumAll.Split(CStr(sSplitStr).ToCharArray(), sAyetCozumAll.Length, StringSplitOptions.RemoveEmptyEntries)
+                For j = 0 To aAyetArr.Length - 1
+                    If aAyetArr(j) <> "<b><b></b>" And aAyetArr(j) <> "<b></b>" Then
+                        ' Start 3 and length IndexOf("-)") - 3 are right only when the piece begins
+                        ' with "<b>": "<b>12-) </b>..." gives start 3 and length 2, so "12". Anything
+                        ' else in front breaks the CInt.
+                        nAyetID = CInt(aAyetArr(j).Substring((aAyetArr(j).IndexOf("<b>")) + 3, aAyetArr(j).IndexOf("-)") - 3))
+                        ' When the marker lacks its closing "</b>", it is added so the position lookup
+                        ' below finds "-) </b>".
+                        If aAyetArr(j).IndexOf("-) </b>".ToCharArray) > -1 Then
+                        Else
+                            aAyetArr(j) = aAyetArr(j).Replace("-) ", "-) </b>")
+                        End If
+                        ' The Arabic-Latin text starts seven characters after "-) </b>" and stops just
+                        ' before the first ";"; the commentary is everything after that ";". A verse with no
+                        ' ";" makes Substring throw.
+                        sAyetArapcaLatin = aAyetArr(j).Substring(aAyetArr(j).IndexOf("-) </b>") + 7, aAyetArr(j).IndexOf(";") - (aAyetArr(j).IndexOf("-) </b>") + 7))
+                        sAyetCozum = aAyetArr(j).Substring(aAyetArr(j).IndexOf(";") + 1)
+
+                        ' Single quotes become backticks so no value holds a quote that would end its
+                        ' SQL string literal.
+                        sSQL = "Insert Into tbl_ZenvaLioAH (ZenvaLioSureID,ZenvaLioSureAdi,ZenvaLioAyetID,ZenvaLioArapcaLatin,ZenvaLio) " & _
+                            "Values  (" & i + 1 & ",'" & sSureAdi.Replace("'", "`") & "'," & nAyetID & ",'" & sAyetArapcaLatin.Replace("'", "`") & "','" & sAyetCozum.Replace("'", "`") & "')"
+                        oCmd = New OleDb.OleDbCommand(sSQL, _oConn)
+                        oCmd.ExecuteNonQuery()
+                        oCmd.Dispose()
+                    End If
+                Next j
 
 
-        Next i
+            Next i
 
-        ' Counts main-table verses with no matching chapter and verse in the staging table. Any
-        ' nonzero count aborts here, so the UPDATE below runs only when the import covers every
-        ' verse.
-        sSQL = "SELECT count(tbl_ZenvaLio.ZenvaLioID) " & _
-                "FROM(tbl_ZenvaLio) " & _
-                "WHERE tbl_ZenvaLio.ZenvaLioID not IN (" & _
-                "Select tbl_ZenvaLio.ZenvaLioID " & _
-                "FROM tbl_ZenvaLio INNER JOIN tbl_ZenvaLioAH ON " & _
-                "(tbl_ZenvaLio.ZenvaLioSureID = tbl_ZenvaLioAH.ZenvaLioSureID) " & _
-                "AND (tbl_ZenvaLio.ZenvaLioAyetID = tbl_ZenvaLioAH.ZenvaLioAyetID));"
+            ' Counts main-table verses with no matching chapter and verse in the staging table. Any
+            ' nonzero count aborts here, so the UPDATE below runs only when the import covers every
+            ' verse.
+            sSQL = "SELECT count(tbl_ZenvaLio.ZenvaLioID) " & _
+                    "FROM(tbl_ZenvaLio) " & _
+                    "WHERE tbl_ZenvaLio.ZenvaLioID not IN (" & _
+                    "Select tbl_ZenvaLio.ZenvaLioID " & _
+                    "FROM tbl_ZenvaLio INNER JOIN tbl_ZenvaLioAH ON " & _
+                    "(tbl_ZenvaLio.ZenvaLioSureID = tbl_ZenvaLioAH.ZenvaLioSureID) " & _
+                    "AND (tbl_ZenvaLio.ZenvaLioAyetID = tbl_ZenvaLioAH.ZenvaLioAyetID));"
 
-        oAdpAyetSayisi = New OleDb.OleDbDataAdapter(sSQL, _oConn)
-        oDataSetAyetSayisi = New DataSet("tbl_ZenvaLio")
-        oAdpAyetSayisi.Fill(oDataSetAyetSayisi, "tbl_ZenvaLio")
-        oTable = oDataSetAyetSayisi.Tables("tbl_ZenvaLio")
+            oAdpAyetSayisi = New OleDb.OleDbDataAdapter(sSQL, _oConn)
+            oDataSetAyetSayisi = New DataSet("tbl_ZenvaLio")
+            oAdpAyetSayisi.Fill(oDataSetAyetSayisi, "tbl_ZenvaLio")
+            oTable = oDataSetAyetSayisi.Tables("tbl_ZenvaLio")
 
-        oRows = oTable.Rows
-        If oRows.Count > 0 Then
-            If oRows(0).Item(0) > 0 Then
-                MsgBox("Eksik ayet var!")
-                _oConn.Close()
-                Exit Sub
+            oRows = oTable.Rows
+            If oRows.Count > 0 Then
+                If oRows(0).Item(0) > 0 Then
+                    MsgBox("Eksik ayet var!")
+                    _oConn.Close()
+                    Exit Sub
+                End If
             End If
-        End If
 
-        Dim sUpdateSQL As String = "UPDATE tbl_ZenvaLio INNER JOIN tbl_ZenvaLioAH ON " & _
-                    "(tbl_ZenvaLio.ZenvaLioSureID=tbl_ZenvaLioAH.ZenvaLioSureID) AND " & _
-                    "(tbl_ZenvaLio.ZenvaLioAyetID=tbl_ZenvaLioAH.ZenvaLioAyetID) " & _
-                    "SET tbl_ZenvaLio.ZenvaLioArapcaLatin = tbl_ZenvaLioAH.ZenvaLioArapcaLatin, " & _
-                    "tbl_ZenvaLio.ZenvaLio = tbl_ZenvaLioAH.ZenvaLio, " & _
-                    "tbl_ZenvaLio.ZenvaLioSureAdi=tbl_ZenvaLioAH.ZenvaLioSureAdi;"
+            Dim sUpdateSQL As String = "UPDATE tbl_ZenvaLio INNER JOIN tbl_ZenvaLioAH ON " & _
+                        "(tbl_ZenvaLio.ZenvaLioSureID=tbl_ZenvaLioAH.ZenvaLioSureID) AND " & _
+                        "(tbl_ZenvaLio.ZenvaLioAyetID=tbl_ZenvaLioAH.ZenvaLioAyetID) " & _
+                        "SET tbl_ZenvaLio.ZenvaLioArapcaLatin = tbl_ZenvaLioAH.ZenvaLioArapcaLatin, " & _
+                        "tbl_ZenvaLio.ZenvaLio = tbl_ZenvaLioAH.ZenvaLio, " & _
+                        "tbl_ZenvaLio.ZenvaLioSureAdi=tbl_ZenvaLioAH.ZenvaLioSureAdi;"
 
-        oCmd = New OleDb.OleDbCommand(sUpdateSQL, _oConn)
-        oCmd.ExecuteReader()
-        oCmd.Dispose()
+            oCmd = New OleDb.OleDbCommand(sUpdateSQL, _oConn)
+            oCmd.ExecuteNonQuery()
+            oCmd.Dispose()
 
-        _oConn.Close()
+            _oConn.Close()
+        Catch
+            _oConn.Close()
+            Throw
+        End Try
 
         MsgBox("bitti")
     End Sub
@@ -551,19 +558,20 @@ Partial Public Class frmZenvaLio
                         Do While nStartIndex > -1
                             nLastIndex = nStartIndex + 1
                             ' The first word starts at 0, later ones one past the space: in "ab cd
-                            ' ef" the passes take "ab" (0 to 2) and "cd" (3 to 5).
+                            ' ef" the passes take "ab" (0 to 2), "cd" (3 to 5) and "ef" (6 to 8),
+                            ' which ends at the space put after the text. An empty text gives none.
                             If nLastIndex = 1 Then
                                 nLastIndex = 0
                             End If
-                            nStartIndex = oRow("ZenvaLio").ToString.IndexOf(" ", nStartIndex + 1)
+                            nStartIndex = (oRow("ZenvaLio").ToString & " ").IndexOf(" ", nStartIndex + 1)
                             If nStartIndex > -1 Then
-                                ' sWord holds every word added so far, space separated, and is
+                                ' sWord holds every word added so far, each between spaces, and is
                                 ' searched for " word " case-insensitively to keep duplicates out
                                 ' across all rows. The punctuation list must match the one on the
                                 ' next line.
                                 If (sWord.IndexOf(" " & oRow("ZenvaLio").ToString.Substring(nLastIndex, nStartIndex - nLastIndex).Replace("(", "").Replace(")", "").Replace(",", "").Replace("""", "").Replace("{", "").Replace("}", "").Replace(":", "").Replace("...", "").Replace(".", "").Replace("!", "").Replace("?", "").Replace(";", "") & " ", 0, sWord.Length, StringComparison.InvariantCultureIgnoreCase) = -1) Then
                                     sTempWord = oRow("ZenvaLio").ToString.Substring(nLastIndex, nStartIndex - nLastIndex).Replace("(", "").Replace(")", "").Replace(",", "").Replace("""", "").Replace("{", "").Replace("}", "").Replace(":", "").Replace("...", "").Replace(".", "").Replace("!", "").Replace("?", "").Replace(";", "")
-                                    sWord = sWord & " " & sTempWord
+                                    sWord = sWord & " " & sTempWord & " "
                                     sSQL = "Insert Into tbl_WordList (Words,WordsClear) Values (?,?)"
                                     oCmd = New OleDb.OleDbCommand(sSQL, _oConn)
                                     oCmd.Parameters.AddWithValue("@Words", sTempWord)
@@ -612,11 +620,11 @@ Partial Public Class frmZenvaLio
                                     nLastIndex = 0
                                 End If
 
-                                nStartIndex = oRow("ZenvaLioArapcaLatin").ToString.IndexOf(" ", nStartIndex + 1)
+                                nStartIndex = (oRow("ZenvaLioArapcaLatin").ToString & " ").IndexOf(" ", nStartIndex + 1)
                                 If nStartIndex > -1 Then
                                     If (sWord.IndexOf(" " & oRow("ZenvaLioArapcaLatin").ToString.Substring(nLastIndex, nStartIndex - nLastIndex).Replace("(", "").Replace(")", "").Replace(",", "").Replace("""", "").Replace("{", "").Replace("}", "").Replace(":", "").Replace("...", "").Replace(".", "").Replace("!", "").Replace("?", "").Replace(";", "") & " ", 0, sWord.Length, StringComparison.InvariantCultureIgnoreCase) = -1) Then
                                         sTempWord = oRow("ZenvaLioArapcaLatin").ToString.Substring(nLastIndex, nStartIndex - nLastIndex).Replace("(", "").Replace(")", "").Replace(",", "").Replace("""", "").Replace("{", "").Replace("}", "").Replace(":", "").Replace("...", "").Replace(".", "").Replace("!", "").Replace("?", "").Replace(";", "")
-                                        sWord = sWord & " " & sTempWord
+                                        sWord = sWord & " " & sTempWord & " "
                                         sSQLArapca = ""
                                         sSQLArapca = "Insert Into tbl_WordListA (Words,WordsClear) Values (?,?)"
                                         oCmd = New OleDb.OleDbCommand(sSQLArapca, _oConn)

@@ -26,9 +26,10 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         ''' <summary>
-        ''' A data file that is not there is refused, not created.
+        ''' A data file that is not there is refused, not created, and so is a second Open.
         ''' </summary>
         Public Sub Open()
+            If Connection IsNot Nothing Then Throw New InvalidOperationException("The connection is already open.")
             Connection = New SqliteConnection("Data Source=" & _sDataSource & ";FailIfMissing=True")
             Connection.Open()
         End Sub
@@ -110,6 +111,12 @@ Namespace Global.System.Data.OleDb
             Return oTable.CreateDataReader()
         End Function
 
+        Public Function ExecuteNonQuery() As Integer
+            Using oCmd As SqliteCommand = _oConn.CreateCommand(_sSQL, Parameters.Values)
+                Return oCmd.ExecuteNonQuery()
+            End Using
+        End Function
+
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
@@ -118,10 +125,12 @@ Namespace Global.System.Data.OleDb
         Implements IDisposable
         Private ReadOnly _sSQL As String
         Private ReadOnly _oConn As OleDbConnection
+        Public ReadOnly Property SelectCommand As OleDbCommand
 
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
             _sSQL = selectCommandText
             _oConn = selectConnection
+            SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
         End Sub
 
         ''' <summary>
@@ -133,7 +142,7 @@ Namespace Global.System.Data.OleDb
                 Dim bClosed As Boolean = _oConn.Connection Is Nothing
                 If bClosed Then _oConn.Open()
                 Try
-                    Using oCmd As SqliteCommand = _oConn.CreateCommand(_sSQL, New List(Of Object))
+                    Using oCmd As SqliteCommand = _oConn.CreateCommand(_sSQL, SelectCommand.Parameters.Values)
                         Using oAdapter As New SqliteDataAdapter(oCmd)
                             Return oAdapter.Fill(dataSet, srcTable)
                         End Using

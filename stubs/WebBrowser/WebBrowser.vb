@@ -30,6 +30,15 @@ Namespace Global.System.Windows.Forms
             End Get
         End Property
 
+        ''' <summary>
+        ''' Navigate loads its page at once here, so a page is complete as soon as there is one.
+        ''' </summary>
+        Public ReadOnly Property ReadyState As WebBrowserReadyState
+            Get
+                Return If(_oDocument Is Nothing, WebBrowserReadyState.Uninitialized, WebBrowserReadyState.Complete)
+            End Get
+        End Property
+
         Public ReadOnly Property StatusText As String
             Get
                 Return _sStatusText

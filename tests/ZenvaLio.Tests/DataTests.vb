@@ -26,6 +26,17 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub SplashReadsTheRowsThatHoldItsWord()
+        Ui.Run(Sub()
+                   Dim frmSplash As QualaTia = Ui.Splash()
+                   Dim oRows As DataRowCollection = frmSplash.GetData(0, False, Nothing, "bilgi")
+                   Assert.Equal({"1", "5", "7", "12", "15"}, oRows.Cast(Of DataRow).Select(Function(r) r("ZenvaLioID").ToString))
+                   oRows = frmSplash.GetData(2, False, Nothing, "yolun")
+                   Assert.Equal({"10", "11"}, oRows.Cast(Of DataRow).Select(Function(r) r("ZenvaLioID").ToString))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub GetDataGivesChaptersWordsAndRelatedForms()
         Ui.Run(Sub()
                    Dim frm As frmZenvaLio = Ui.Main()

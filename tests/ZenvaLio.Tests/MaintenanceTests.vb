@@ -11,6 +11,7 @@ Public Class MaintenanceTests
                        Ui.InputAnswer = "T"
                        Ui.Click(frm.btnIndexing)
                        Assert.Equal({"Enter Type", "bitti"}, Ui.Captions.Take(1).Concat(Ui.Messages))
+                       Assert.Equal("1", Data.Sql("SELECT count(*) FROM tbl_WordList WHERE Words = 'görür';"))
 
                        frm = Ui.Main(True)
                        frm.tbZenvaLio.SelectedIndex = 1
@@ -36,6 +37,7 @@ Public Class MaintenanceTests
                        Ui.InputAnswer = "T"
                    End Sub)
             Assert.Equal("nurun|nurun", Data.Sql("SELECT Words, WordsClear FROM tbl_WordListA WHERE Words = 'nurun';"))
+            Assert.Equal("1", Data.Sql("SELECT count(*) FROM tbl_WordListA WHERE Words = 'fil-kalb';"))
             Assert.Equal("0", Data.Sql("SELECT count(*) FROM tbl_WordListA WHERE Words = 'bahçenin';"))
             Assert.Equal(sWords, Data.Sql("SELECT count(*) FROM tbl_WordList;"))
         End Using
@@ -45,11 +47,11 @@ Public Class MaintenanceTests
     ''' The HTML export that the import reads: chapters after "#", each a name after "£" and its
     ''' verses, each "<b>N-) </b>" with its transliteration and commentary split by ";". It lies,
     ''' and the chapter files come, under the program's own paths, which Mono without MONO_IOMAP
-    ''' reads as file names in the current folder.
+    ''' reads as file names beside the program's folder.
     ''' </summary>
-    Private Shared Function Import(ByVal nSkipVerse As Integer) As String
-        Dim sFolder As String = Path.Combine(Path.GetTempPath, "zenvalio-import-" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(sFolder)
+    Private Shared ReadOnly _sImportFile As String = Application.StartupPath & "\AH_PDF\kuran_cozum_lt.html"
+
+    Private Shared Sub Import(ByVal nSkipVerse As Integer)
         Dim sbHtml As New Text.StringBuilder
         For Each oChapter In {New With {.Name = "Işık Yeni", .Verses = 3}, New With {.Name = "Yol", .Verses = 4}, New With {.Name = "Bahçe", .Verses = 5}}
             sbHtml.Append("#£" & oChapter.Name & "<p>")
@@ -57,35 +59,39 @@ Public Class MaintenanceTests
                 If oChapter.Verses * 10 + nVerse <> nSkipVerse Then sbHtml.Append("<b>" & nVerse & "-) </b>yeni okunuş " & nVerse & ";" & oChapter.Name & " için yeni açıklama " & nVerse & ".")
             Next
         Next
-        File.WriteAllText(Path.Combine(sFolder, "J:\WORKS\Works0003\Progs\ZenvaLio\AH_PDF\KURAN-I KERIM COZUMU 3 loaded.html"), sbHtml.ToString)
-        Return sFolder
-    End Function
+        File.WriteAllText(_sImportFile, sbHtml.ToString)
+    End Sub
 
-    Private Shared Sub ClickImport(ByVal sFolder As String)
-        Dim sCurrent As String = Environment.CurrentDirectory
-        Environment.CurrentDirectory = sFolder
-        Try
-            Ui.Run(Sub()
-                       Dim frm As frmZenvaLio = Ui.Main()
-                       Ui.Click(frm.btnLoadNewData)
-                   End Sub)
-        Finally
-            Environment.CurrentDirectory = sCurrent
-        End Try
+    Private Shared Sub ClickImport()
+        Ui.Run(Sub() Ui.Click(Ui.Main().btnLoadNewData))
     End Sub
 
     <Fact>
     Public Sub ImportUpdatesTheTextsAndWritesChapterFiles()
         Using New Data
             Data.Sql("DELETE FROM tbl_ZenvaLio WHERE ZenvaLioSureID < 0;")
-            Dim sFolder As String = Import(0)
-            ClickImport(sFolder)
+            Dim sChapterFile As String = Application.StartupPath & "\AH_PDF\Sureler\3-Bahçe.html"
+            File.Delete(sChapterFile)
+            Import(0)
+            ClickImport()
             Assert.Equal({"bitti"}, Ui.Messages)
             Assert.Equal("Işık Yeni|yeni okunuş 2|Işık Yeni için yeni açıklama 2.|الضياء",
                          Data.Sql("SELECT ZenvaLioSureAdi, ZenvaLioArapcaLatin, ZenvaLio, ZenvaLioSureArapcaAdi FROM tbl_ZenvaLio WHERE ZenvaLioSureID = 1 AND ZenvaLioAyetID = 2;"))
             Assert.Equal("12", Data.Sql("SELECT count(*) FROM tbl_ZenvaLio WHERE ZenvaLio LIKE '% için yeni açıklama %';"))
-            Dim sChapter As String = File.ReadAllText(Path.Combine(sFolder, "J:\WORKS\Works0003\Progs\ZenvaLio\AH_PDF\Sureler\3-Bahçe.html"))
-            Assert.StartsWith("<p><br><br><b>1-) </b>yeni okunuş 1;Bahçe için yeni açıklama 1.<br><br><b>2-) </b>", sChapter)
+            Assert.StartsWith("<p><br><br><b>1-) </b>yeni okunuş 1;Bahçe için yeni açıklama 1.<br><br><b>2-) </b>", File.ReadAllText(sChapterFile))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportThatFailsToParseLeavesTheDataOpenToTheNextRun()
+        Using New Data
+            Data.Sql("DELETE FROM tbl_ZenvaLio WHERE ZenvaLioSureID < 0;")
+            Import(0)
+            File.WriteAllText(_sImportFile, File.ReadAllText(_sImportFile).Replace("yeni okunuş 2;", "yeni okunuş 2 "))
+            Assert.IsType(Of ArgumentOutOfRangeException)(Assert.Throws(Of Reflection.TargetInvocationException)(Sub() ClickImport()).InnerException)
+            Import(0)
+            ClickImport()
+            Assert.Equal({"bitti"}, Ui.Messages)
         End Using
     End Sub
 
@@ -94,7 +100,8 @@ Public Class MaintenanceTests
         Using New Data
             Data.Sql("DELETE FROM tbl_ZenvaLio WHERE ZenvaLioSureID < 0;")
             Dim sText As String = Data.Sql("SELECT ZenvaLio FROM tbl_ZenvaLio WHERE ZenvaLioSureID = 2 AND ZenvaLioAyetID = 3;")
-            ClickImport(Import(43))
+            Import(43)
+            ClickImport()
             Assert.Equal({"Eksik ayet var!"}, Ui.Messages)
             Assert.Equal(sText, Data.Sql("SELECT ZenvaLio FROM tbl_ZenvaLio WHERE ZenvaLioSureID = 2 AND ZenvaLioAyetID = 3;"))
             Assert.Equal("11", Data.Sql("SELECT count(*) FROM tbl_ZenvaLioAH;"))

@@ -110,6 +110,7 @@ Public Class PagesTests
                    Dim frm As frmZenvaLio = Ui.Main()
                    Assert.Equal({"Önsöz", "1-) Işık", "3-) Bahçe"}, Search(frm, "bilgi"))
                    Assert.Equal({"1-) Işık"}, Search(frm, """kalbin içindeki""", True))
+                   Assert.Equal({"1-) Işık"}, Search(frm, """kalbin içindeki"))
                    Assert.Equal({"Giriş", "1-) Işık", "2-) Yol", "3-) Bahçe"}, Search(frm, "yol bahçe"))
                    frm.chkAllWords.Checked = True
                    Assert.Equal({"Giriş"}, Search(frm, "yol bahçe"))
@@ -197,6 +198,9 @@ Public Class PagesTests
                    Assert.Contains("background-color: #FF6636"">kalbin</font>", sHtml)
                    Assert.Contains("background-color: #00CC00"">bilgi</font>", sHtml)
                    Assert.Empty(Ui.Captions)
+                   frm.txtSearchContent.Text = """kalbin"
+                   frm.btnSearchContent.PerformClick()
+                   Assert.Contains("background-color: #FF6636"">kalbin</font>", frm.wbZenvaLioArama.Document.Body.OuterHtml)
 
                    frm.txtSearchContent.Text = "yokyok"
                    Ui.Key(frm.txtSearchContent, Keys.Enter)
@@ -231,6 +235,14 @@ Public Class PagesTests
                    Ui.Key(frm.txtSearch, Keys.Enter)
                    Assert.False(frm.lstSearch.Visible)
                    Assert.Equal({"Giriş", "1-) Işık", "2-) Yol"}, Results(frm))
+                   For Each txt As TextBox In {frm.txtSearch, frm.txtSearchContent}
+                       txt.Text = "bilgi ışık"
+                       txt.Select(5, 0)
+                       txt.SelectedText = "y"
+                       Assert.Equal("bilgiy ışık", txt.Text)
+                       Assert.Equal(6, txt.SelectionStart)
+                       Assert.Equal(0, txt.SelectionLength)
+                   Next
 
                    frm.rdbClosed.Checked = True
                    Assert.Equal(AutoCompleteMode.Suggest, frm.txtSearch.AutoCompleteMode)
@@ -239,6 +251,9 @@ Public Class PagesTests
                    frm.txtSearch.SelectedText = "ı"
                    Assert.Equal("ışı", frm.txtSearch.Text)
                    Assert.True(frm.lstSearch.Visible)
+                   frm.txtSearch.Text = "bilgi ışığ"
+                   Ui.Key(frm.lstSearch, Keys.Enter)
+                   Assert.Equal("bilgi ışığa", frm.txtSearch.Text)
 
                    frm.txtSearchContent.Text = "bah"
                    Assert.True(frm.lstSearch.Visible)
