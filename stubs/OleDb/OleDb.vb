@@ -98,12 +98,19 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         ''' <summary>
+        ''' The SQLite command for this statement and its values.
+        ''' </summary>
+        Friend Function ToSqliteCommand() As SqliteCommand
+            Return _oConn.CreateCommand(_sSQL, Parameters.Values)
+        End Function
+
+        ''' <summary>
         ''' Runs any statement on the open connection, INSERT, UPDATE and DELETE included, and gives
         ''' its rows already read, so no statement is left pending.
         ''' </summary>
         Public Function ExecuteReader() As DbDataReader
             Dim oTable As New DataTable
-            Using oCmd As SqliteCommand = _oConn.CreateCommand(_sSQL, Parameters.Values)
+            Using oCmd As SqliteCommand = ToSqliteCommand()
                 Using oReader As SqliteDataReader = oCmd.ExecuteReader()
                     oTable.Load(oReader)
                 End Using
@@ -112,7 +119,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Function ExecuteNonQuery() As Integer
-            Using oCmd As SqliteCommand = _oConn.CreateCommand(_sSQL, Parameters.Values)
+            Using oCmd As SqliteCommand = ToSqliteCommand()
                 Return oCmd.ExecuteNonQuery()
             End Using
         End Function
@@ -123,12 +130,10 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbDataAdapter
         Implements IDisposable
-        Private ReadOnly _sSQL As String
         Private ReadOnly _oConn As OleDbConnection
         Public ReadOnly Property SelectCommand As OleDbCommand
 
         Public Sub New(ByVal selectCommandText As String, ByVal selectConnection As OleDbConnection)
-            _sSQL = selectCommandText
             _oConn = selectConnection
             SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
         End Sub
@@ -142,7 +147,7 @@ Namespace Global.System.Data.OleDb
                 Dim bClosed As Boolean = _oConn.Connection Is Nothing
                 If bClosed Then _oConn.Open()
                 Try
-                    Using oCmd As SqliteCommand = _oConn.CreateCommand(_sSQL, SelectCommand.Parameters.Values)
+                    Using oCmd As SqliteCommand = SelectCommand.ToSqliteCommand()
                         Using oAdapter As New SqliteDataAdapter(oCmd)
                             Return oAdapter.Fill(dataSet, srcTable)
                         End Using
