@@ -8,7 +8,7 @@ Partial Public Class frmZenvaLio
 #End Region
 
     'Gelen kelime veya kelimeleri renk(renkslike) değeri ile renklendirir
-    Protected Function ColorizeSeachString(ByVal sString As String)
+    Protected Function ColorizeSearchString(ByVal sString As String)
         ' Wraps each occurrence of the search words and their related forms in sString in a
         ' coloured anchor and returns the HTML. It reads _strSearchString, _colSameWords and
         ' _colColorized, and when _bFromSearchContent is set, the in-results fields as well.

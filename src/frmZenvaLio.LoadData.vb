@@ -389,13 +389,13 @@ Partial Public Class frmZenvaLio
 
             End If
 
-            Dim xDataAdaper As OleDbDataAdapter
-            xDataAdaper = New OleDbDataAdapter(strSQL, _oConn)
+            Dim xDataAdapter As OleDbDataAdapter
+            xDataAdapter = New OleDbDataAdapter(strSQL, _oConn)
 
             Dim xDataSet As DataSet
             xDataSet = New DataSet("tbl_ZenvaLio")
 
-            xDataAdaper.Fill(xDataSet, "tbl_ZenvaLio")
+            xDataAdapter.Fill(xDataSet, "tbl_ZenvaLio")
 
 
             Dim xDataTable As DataTable
@@ -406,7 +406,7 @@ Partial Public Class frmZenvaLio
 
             xDataTable.Dispose()
             xDataSet.Dispose()
-            xDataAdaper.Dispose()
+            xDataAdapter.Dispose()
 
             Return xDataRowCollection
 

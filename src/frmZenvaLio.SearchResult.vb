@@ -164,16 +164,16 @@ Partial Public Class frmZenvaLio
                     End If
 
                     If Me.chkLatinArama.Checked Then
-                        sHTML = "<div align=""right""><font face=""Verdana, Tahoma, Helvetica""  size=""2""><i>" & obj("ZenvaLioAyetID") & "-) " & ColorizeSeachString(sArapcaLatin) & "</i></font></div><br>"
+                        sHTML = "<div align=""right""><font face=""Verdana, Tahoma, Helvetica""  size=""2""><i>" & obj("ZenvaLioAyetID") & "-) " & ColorizeSearchString(sArapcaLatin) & "</i></font></div><br>"
                         Me.wbZenvaLioArama.Document.Write(sHTML)
                     End If
                 End If
 
                 If Me.chkKuranCozumuArama.Checked Then
                     If nSureID > 0 Then
-                        sHTML = "<div align=""left""><font face=""Verdana, Tahoma, Helvetica""  size=""2""><b>" & obj("ZenvaLioAyetID") & "-) </b>" & ColorizeSeachString(s) & "</font></div><br>"
+                        sHTML = "<div align=""left""><font face=""Verdana, Tahoma, Helvetica""  size=""2""><b>" & obj("ZenvaLioAyetID") & "-) </b>" & ColorizeSearchString(s) & "</font></div><br>"
                     Else
-                        sHTML = "<div align=""left""><font face=""Verdana, Tahoma, Helvetica""  size=""2"">" & ColorizeSeachString(s) & "</font></div><br>"
+                        sHTML = "<div align=""left""><font face=""Verdana, Tahoma, Helvetica""  size=""2"">" & ColorizeSearchString(s) & "</font></div><br>"
                     End If
                     Me.wbZenvaLioArama.Document.Write(sHTML)
                 End If

@@ -1,7 +1,7 @@
 Partial Public Class frmZenvaLio
     Inherits System.Windows.Forms.Form
 
-    Private Sub txtSearchContentContent_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSearchContent.TextChanged
+    Private Sub txtSearchContent_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSearchContent.TextChanged
         If _bFromUpDown Then
             _bFromUpDown = False
             Exit Sub
@@ -479,7 +479,7 @@ Partial Public Class frmZenvaLio
 
         Dim sSQL As String
         sSQL = ""
-        Dim sDummy As String = ""
+        Dim sBodyHtml As String = ""
 
         sConn = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & _strAppPath & "\KITAPLAR.mdb"
         oConnKitaplar = New OleDb.OleDbConnection(sConn)
@@ -503,16 +503,16 @@ Partial Public Class frmZenvaLio
             trwZenvaLio.SelectedNode = trwZenvaLio.Nodes(0).Nodes(i)
             ' Read right after the selection, so the node's selection handling must have filled
             ' wbZenvaLio by then.
-            sDummy = wbZenvaLio.Document.Body.OuterHtml
+            sBodyHtml = wbZenvaLio.Document.Body.OuterHtml
             ' Child 4 gets only the first formula and its note; every other child also gets the
             ' second line and note 2.
             If i <> 4 Then
                 sKonu = "<P><strong>Euzü Billahi mineş şeytanir racim<sup><font size=""2"">1</font></sup></strong></P>" & _
                     "<P><strong>BismillahirRahmânirRahiym<sup><font size=""2"">2 </font></sup></strong></P>" & _
-                    "<br>" & sDummy & "<P><strong>www.kitapsitesi.example</strong></P><strong><sup><font size=""2"">1</font></sup></strong><b>İnsandaki vehim kuvvesinin şartlanmalarla &quot;yok&quot;u var, &quot;var&quot;ı yok olarak düşünmesi sonucu; insana kendini Allâh Esmâ`sı dışında bağımsız bir varlık ve beden kabul ettiren; bunun sonucu olarak da gökte bir tanrı kabulüne yönlendiren, taşlanmış şeytanî vesveselerden, Hakikatim olan Allâh Esmâ`sının koruyucu kuvvelerine sığınırım.</b> <p><strong><sup><font size=""2"">2</font></sup></strong><b>İsmi Allâh olanın, hakikatim olan Rahman ve Rahıym Esmâ`ları özellikleriyle...</b></p><br>"
+                    "<br>" & sBodyHtml & "<P><strong>www.kitapsitesi.example</strong></P><strong><sup><font size=""2"">1</font></sup></strong><b>İnsandaki vehim kuvvesinin şartlanmalarla &quot;yok&quot;u var, &quot;var&quot;ı yok olarak düşünmesi sonucu; insana kendini Allâh Esmâ`sı dışında bağımsız bir varlık ve beden kabul ettiren; bunun sonucu olarak da gökte bir tanrı kabulüne yönlendiren, taşlanmış şeytanî vesveselerden, Hakikatim olan Allâh Esmâ`sının koruyucu kuvvelerine sığınırım.</b> <p><strong><sup><font size=""2"">2</font></sup></strong><b>İsmi Allâh olanın, hakikatim olan Rahman ve Rahıym Esmâ`ları özellikleriyle...</b></p><br>"
             Else
                 sKonu = "<P><strong>Euzü Billahi mineş şeytanir racim<sup><font size=""2"">1</font></sup></strong></P>" & _
-                "<br>" & sDummy & "<P><strong>www.kitapsitesi.example</strong></P><strong><sup><font size=""2"">1</font></sup></strong><b>İnsandaki vehim kuvvesinin şartlanmalarla &quot;yok&quot;u var, &quot;var&quot;ı yok olarak düşünmesi sonucu; insana kendini Allâh Esmâ`sı dışında bağımsız bir varlık ve beden kabul ettiren; bunun sonucu olarak da gökte bir tanrı kabulüne yönlendiren, taşlanmış şeytanî vesveselerden, Hakikatim olan Allâh Esmâ`sının koruyucu kuvvelerine sığınırım.</b><br><br>"
+                "<br>" & sBodyHtml & "<P><strong>www.kitapsitesi.example</strong></P><strong><sup><font size=""2"">1</font></sup></strong><b>İnsandaki vehim kuvvesinin şartlanmalarla &quot;yok&quot;u var, &quot;var&quot;ı yok olarak düşünmesi sonucu; insana kendini Allâh Esmâ`sı dışında bağımsız bir varlık ve beden kabul ettiren; bunun sonucu olarak da gökte bir tanrı kabulüne yönlendiren, taşlanmış şeytanî vesveselerden, Hakikatim olan Allâh Esmâ`sının koruyucu kuvvelerine sığınırım.</b><br><br>"
             End If
             sSQL = "UPDATE tbl_Konu SET tbl_Konu.Konu ='" & sKonu.Replace("'", "`") & _
                 "' Where tbl_Konu.IcerikID=" & CStr(1470 + i - 4)
