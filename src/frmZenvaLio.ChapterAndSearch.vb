@@ -199,12 +199,12 @@ Partial Public Class frmZenvaLio
                     'Yukarıdaki indexler ayetlerin tam ortalarını bulup o aralıktaki ### sayısını bulmak için.
 
                     'Önce Arapça - Latin ve Çözüm ayetin orta kısmındaki ####(SureID*AyetNo*3)#### kısmını atıyoruz.
-                    strArapcaAyet = strArapcaAyet.Replace(" " & "####" & CStr(SureID * lAyetNo * 3) & "####", "")
+                    strArapcaAyet = strArapcaAyet.Replace(" " & "####" & SureID * lAyetNo * 3 & "####", "")
                     ' The marker is removed together with the space before it. For SureID 2 and
                     ' AyetNo 5 the text " ####30####" goes, while a marker with no space before it
                     ' stays in the output.
-                    strArapcaLatinAyet = strArapcaLatinAyet.Replace(" " & "####" & CStr(SureID * lAyetNo * 3) & "####", "")
-                    strAyet = strAyet.Replace(" " & "####" & CStr(SureID * lAyetNo * 3) & "####", "")
+                    strArapcaLatinAyet = strArapcaLatinAyet.Replace(" " & "####" & SureID * lAyetNo * 3 & "####", "")
+                    strAyet = strAyet.Replace(" " & "####" & SureID * lAyetNo * 3 & "####", "")
                     If SureID > 0 Then
                         If chkArabic.Checked Then
                             strTemp = "<div align=""right"">" & _
@@ -334,9 +334,9 @@ Partial Public Class frmZenvaLio
                     'Yukarıdaki indexler ayetlerin tam ortalarını bulup o aralıktaki ### sayısını bulmak için.
 
                     'Önce Arapça - Latin ve Çözüm ayetin orta kısmındaki ####(SureID*AyetNo*3)#### kısmını atıyoruz.
-                    strArapcaAyet = strArapcaAyet.Replace(" " & "####" & CStr(SureID * lAyetNo * 3) & "####", "")
-                    strArapcaLatinAyet = strArapcaLatinAyet.Replace(" " & "####" & CStr(SureID * lAyetNo * 3) & "####", "")
-                    strAyet = strAyet.Replace(" " & "####" & CStr(SureID * lAyetNo * 3) & "####", "")
+                    strArapcaAyet = strArapcaAyet.Replace(" " & "####" & SureID * lAyetNo * 3 & "####", "")
+                    strArapcaLatinAyet = strArapcaLatinAyet.Replace(" " & "####" & SureID * lAyetNo * 3 & "####", "")
+                    strAyet = strAyet.Replace(" " & "####" & SureID * lAyetNo * 3 & "####", "")
                     If SureID > 0 Then
                         If chkLatin.Checked Then
                             strTemp = "<i>" & drAHKuranData("ZenvaLioAyetID") & "-) " & strArapcaLatinAyet & "</i><br>"
@@ -432,7 +432,7 @@ Partial Public Class frmZenvaLio
 
         ' RemoveEmptyEntries drops the gaps left by repeated spaces, so "ab  gh" gives ab and gh.
         ' An input holding only phrases gives an empty array here.
-        _strSearchString = strTemp.Split(CStr(" "), strTemp.Length, System.StringSplitOptions.RemoveEmptyEntries)
+        _strSearchString = strTemp.Split(" ", strTemp.Length, System.StringSplitOptions.RemoveEmptyEntries)
 
         'Boşlukları ayıkla. Yani iki boşluk koyunca otomatik eklenmesin
         For i = lstrSearchStringStartIndex To _strSearchString.Length - 1
@@ -481,7 +481,7 @@ Partial Public Class frmZenvaLio
                 'Eğer birini alıyorsak o zaman kelimelere ### ekleyelim.
                 Dim sAksanliHarfler() As String
                 ' Empty pieces are dropped, so the leading "###" produces no empty variant.
-                sAksanliHarfler = strWords.Split(CStr("###"), strWords.Length, System.StringSplitOptions.RemoveEmptyEntries)
+                sAksanliHarfler = strWords.Split("###", strWords.Length, System.StringSplitOptions.RemoveEmptyEntries)
                 Dim jWord As Integer
                 jWord = 0
                 strWords = ""
@@ -535,12 +535,12 @@ Partial Public Class frmZenvaLio
                 ' Chapters with an ID of 0 or less are listed by name only; the others get an
                 ' "ID-) " prefix.
                 If drRow("ZenvaLioSureID") <= 0 Then
-                    nodeSureAhKurani.Nodes.Add(CStr(j1), drRow("ZenvaLioSureAdi"))
+                    nodeSureAhKurani.Nodes.Add(j1, drRow("ZenvaLioSureAdi"))
                     ' The running counter j1 is the node key, so this lookup finds the node just
                     ' added even when two rows share a chapter ID. The Tag holds the chapter ID.
                     nodeSureAhKurani.Nodes(j1.ToString).Tag = drRow("ZenvaLioSureID")
                 Else
-                    nodeSureAhKurani.Nodes.Add(CStr(j1), drRow("ZenvaLioSureID") & "-) " & drRow("ZenvaLioSureAdi"))
+                    nodeSureAhKurani.Nodes.Add(j1, drRow("ZenvaLioSureID") & "-) " & drRow("ZenvaLioSureAdi"))
                     nodeSureAhKurani.Nodes(j1.ToString).Tag = drRow("ZenvaLioSureID")
                 End If
             Next
@@ -619,7 +619,7 @@ Partial Public Class frmZenvaLio
             strTemp = strTemp.Replace("""" & arrSearchTemp(i) & """", "").Trim
         Next
 
-        _strContentSearchString = strTemp.Split(CStr(" "), strTemp.Length, System.StringSplitOptions.RemoveEmptyEntries)
+        _strContentSearchString = strTemp.Split(" ", strTemp.Length, System.StringSplitOptions.RemoveEmptyEntries)
 
         'Boşlukları ayıkla. Yani iki boşluk koyunca otomatik eklenmesin
         For i = lstrSearchStringStartIndex To _strContentSearchString.Length - 1
@@ -664,7 +664,7 @@ Partial Public Class frmZenvaLio
                 'Bakalım her kelime için ddb ye yollayıp sadece birini alıyor muyuz?
                 'Eğer birini alıyorsak o zaman kelimelere ### ekleyelim.
                 Dim sAksanliHarfler() As String
-                sAksanliHarfler = strWords.Split(CStr("###"), strWords.Length, System.StringSplitOptions.RemoveEmptyEntries)
+                sAksanliHarfler = strWords.Split("###", strWords.Length, System.StringSplitOptions.RemoveEmptyEntries)
                 Dim jWord As Integer
                 jWord = 0
                 strWords = ""

@@ -36,7 +36,7 @@ Partial Public Class frmZenvaLio
         ' first.
         For i = 0 To _strSearchString.Length - 1
             For j = 0 To _strSearchString.Length - 1
-                If strNewSearchString(i).ToString.Length < strNewSearchString(j).ToString.Length Then
+                If strNewSearchString(i).Length < strNewSearchString(j).Length Then
 
                     strSwap = strNewSearchString(i)
                     strNewSearchString(i) = strNewSearchString(j)
@@ -117,7 +117,7 @@ Partial Public Class frmZenvaLio
             Next
             For i = 0 To _strContentSearchString.Length - 1
                 For j = 0 To _strContentSearchString.Length - 1
-                    If strContentNewSearchString(i).ToString.Length < strContentNewSearchString(j).ToString.Length Then
+                    If strContentNewSearchString(i).Length < strContentNewSearchString(j).Length Then
 
                         strSwap = strContentNewSearchString(i)
                         strContentNewSearchString(i) = strContentNewSearchString(j)

@@ -38,14 +38,14 @@ Partial Public Class frmZenvaLio
             Application.DoEvents()
         Loop
 
-        dt = GetData(CInt(e.Node.Tag), False, _strSearchString, Nothing)
+        dt = GetData(e.Node.Tag, False, _strSearchString, Nothing)
 
         ' With no rows, nothing is written, the tab caption is unchanged and _bHTMLLoaded stays
         ' False.
         If dt.Count > 0 Then
             Dim nSureID As Integer
 
-            nSureID = CInt(dt(0)("ZenvaLioSureID"))
+            nSureID = dt(0)("ZenvaLioSureID")
 
             ' The page is written in pieces. The head and opening body go here, and the closing
             ' tags are written after the verse loop.

@@ -393,7 +393,7 @@ Partial Public Class frmZenvaLio
                 sAyetCozumAll = sCozum.Substring(sCozum.IndexOf("<br><br><b>1"))
                 sAyetCozumAll = sAyetCozumAll.Replace("<br><br>", sSplitStr)
 
-                aAyetArr = sAyetCozumAll.Split(CStr(sSplitStr).ToCharArray(), sAyetCozumAll.Length, StringSplitOptions.RemoveEmptyEntries)
+                aAyetArr = sAyetCozumAll.Split(chSplitStr, sAyetCozumAll.Length, StringSplitOptions.RemoveEmptyEntries)
                 For j = 0 To aAyetArr.Length - 1
                     If aAyetArr(j) <> "<b><b></b>" And aAyetArr(j) <> "<b></b>" Then
                         ' Start 3 and length IndexOf("-)") - 3 are right only when the piece begins
@@ -402,7 +402,7 @@ Partial Public Class frmZenvaLio
                         nAyetID = CInt(aAyetArr(j).Substring((aAyetArr(j).IndexOf("<b>")) + 3, aAyetArr(j).IndexOf("-)") - 3))
                         ' When the marker lacks its closing "</b>", it is added so the position lookup
                         ' below finds "-) </b>".
-                        If aAyetArr(j).IndexOf("-) </b>".ToCharArray) > -1 Then
+                        If aAyetArr(j).IndexOf("-) </b>") > -1 Then
                         Else
                             aAyetArr(j) = aAyetArr(j).Replace("-) ", "-) </b>")
                         End If
@@ -515,7 +515,7 @@ Partial Public Class frmZenvaLio
                 "<br>" & sBodyHtml & "<P><strong>www.kitapsitesi.example</strong></P><strong><sup><font size=""2"">1</font></sup></strong><b>İnsandaki vehim kuvvesinin şartlanmalarla &quot;yok&quot;u var, &quot;var&quot;ı yok olarak düşünmesi sonucu; insana kendini Allâh Esmâ`sı dışında bağımsız bir varlık ve beden kabul ettiren; bunun sonucu olarak da gökte bir tanrı kabulüne yönlendiren, taşlanmış şeytanî vesveselerden, Hakikatim olan Allâh Esmâ`sının koruyucu kuvvelerine sığınırım.</b><br><br>"
             End If
             sSQL = "UPDATE tbl_Konu SET tbl_Konu.Konu ='" & sKonu.Replace("'", "`") & _
-                "' Where tbl_Konu.IcerikID=" & CStr(1470 + i - 4)
+                "' Where tbl_Konu.IcerikID=" & 1470 + i - 4
 
             oCmd = New OleDb.OleDbCommand(sSQL, oConnKitaplar)
             oCmd.ExecuteReader()
