@@ -115,9 +115,7 @@ Public NotInheritable Class QualaTia
             If nSureID <> 0 Then _oAdapter.SelectCommand.Parameters.AddWithValue("@SureID", nSureID)
             Dim _ds As New DataSet("tbl_ZenvaLio")
             _oAdapter.Fill(_ds, "tbl_ZenvaLio")
-            Dim _dt As DataTable = _ds.Tables("tbl_ZenvaLio")
-            Dim _rowQuery As DataRowCollection = _dt.Rows
-            Return _rowQuery
+            Return _ds.Tables("tbl_ZenvaLio").Rows
         Catch
             ' Only error number 5 is handled. A missing data file ends the app, and any other
             ' cause shows the administrator advice. Every other error is thrown on to the caller.

@@ -386,7 +386,7 @@ Partial Public Class frmZenvaLio
 
         Dim arrSearchTemp As String()
 
-        Dim lCurrentPos, lStart, lEnd, lstrSearchStringStartIndex, lArraySize, lWordsLen As Integer
+        Dim lCurrentPos, lStart, lEnd, lstrSearchStringStartIndex, lArraySize As Integer
         lCurrentPos = 0
         lStart = 0
         lEnd = 0
@@ -451,12 +451,9 @@ Partial Public Class frmZenvaLio
 
         lstrSearchStringStartIndex = _strSearchString.Length
         'Eğer tek eleman varsa ve o : "" ise sil
-        Dim lEmptyLen As Integer
-        lEmptyLen = 0
         ' A lone empty entry is overwritten by the first phrase instead of being kept ahead of it.
         If lstrSearchStringStartIndex = 1 AndAlso _strSearchString(0) = "" Then
             lstrSearchStringStartIndex = 0
-            lEmptyLen = 1
         End If
         'Sonuna ekle
         ReDim Preserve _strSearchString(lstrSearchStringStartIndex + lArraySize - 1)
@@ -467,7 +464,6 @@ Partial Public Class frmZenvaLio
         Next
 
         lstrSearchStringStartIndex = _strSearchString.Length
-        lWordsLen = _strSearchString.Length
         'Aynı köklü kelimeleri ve renkleri ayarla
         strOrjWords = ""
         strWords = ""
@@ -580,7 +576,7 @@ Partial Public Class frmZenvaLio
 
         Dim arrSearchTemp As String()
 
-        Dim lCurrentPos, lStart, lEnd, lstrSearchStringStartIndex, lArraySize, lWordsLen As Integer
+        Dim lCurrentPos, lStart, lEnd, lstrSearchStringStartIndex, lArraySize As Integer
         lCurrentPos = 0
         lStart = 0
         lEnd = 0
@@ -638,11 +634,8 @@ Partial Public Class frmZenvaLio
 
         lstrSearchStringStartIndex = _strContentSearchString.Length
         'Eğer tek eleman varsa ve o : "" ise sil
-        Dim lEmptyLen As Integer
-        lEmptyLen = 0
         If lstrSearchStringStartIndex = 1 AndAlso _strContentSearchString(0) = "" Then
             lstrSearchStringStartIndex = 0
-            lEmptyLen = 1
         End If
         'Sonuna ekle
         ReDim Preserve _strContentSearchString(lstrSearchStringStartIndex + lArraySize - 1)
@@ -651,7 +644,6 @@ Partial Public Class frmZenvaLio
         Next
 
         lstrSearchStringStartIndex = _strContentSearchString.Length
-        lWordsLen = _strContentSearchString.Length
         'Aynı köklü kelimeleri ve renkleri ayarla
         strOrjWords = ""
         strWords = ""
@@ -721,18 +713,13 @@ Partial Public Class frmZenvaLio
     Private Function GetOrjWords(ByVal sWord As String) As String
         'Kelimenin kökünü bul
         Dim strOrjWord As String
-        Dim j As Integer
         Dim drAhKuranDatas As DataRowCollection
-        Dim strTempWord As String
         strOrjWord = ""
-        j = 0
 
-        strTempWord = sWord
         drAhKuranDatas = GetData(0, False, Nothing, sWord)
 
         If drAhKuranDatas.Count > 0 Then
             For Each drAhKuranData In drAhKuranDatas
-                j += 1
                 sWord = drAhKuranData("Words").ToString
                 strOrjWord = strOrjWord & "###" & sWord
             Next

@@ -520,14 +520,12 @@ Partial Public Class frmZenvaLio
             oCmd = New OleDb.OleDbCommand(sSQL, oConnKitaplar)
             oCmd.ExecuteReader()
             oCmd.Dispose()
-            sSQL = ""
         Next i
         oConnKitaplar.Close()
         MsgBox("bitti")
     End Sub
 
     Private Sub btnIndexing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIndexing.Click
-        Dim nWordID As Long = 0
         Dim sWord As String = ""
         Dim sTempWord As String = ""
 
@@ -543,7 +541,6 @@ Partial Public Class frmZenvaLio
 
                 If oDR.Count > 0 Then
                     _oConn.Open()
-                    sSQL = ""
 
                     sSQL = "DELETE FROM tbl_WordList "
                     Dim oCmd As New OleDb.OleDbCommand(sSQL, _oConn)
@@ -551,7 +548,6 @@ Partial Public Class frmZenvaLio
                     oCmd.Dispose()
 
                     For Each oRow As Object In oDR
-                        Dim nLength As Integer = oRow("ZenvaLio").ToString.Length
                         Dim nStartIndex As Integer = 0
                         Dim nLastIndex As Integer = 0
 
@@ -579,7 +575,6 @@ Partial Public Class frmZenvaLio
                                     oCmd.Parameters.AddWithValue("@WordsClear", If(WordParser(sTempWord), ""))
                                     oCmd.ExecuteReader()
                                     oCmd.Dispose()
-                                    nWordID += 1
                                 End If
                             End If
 
@@ -590,7 +585,6 @@ Partial Public Class frmZenvaLio
                 MsgBox("bitti")
 
             Case Else
-                nWordID = 0
                 sWord = ""
                 sTempWord = ""
 
@@ -601,7 +595,6 @@ Partial Public Class frmZenvaLio
 
                 If oDRArapcaLatin.Count > 0 Then
                     _oConn.Open()
-                    sSQLArapca = ""
 
                     sSQLArapca = "DELETE FROM tbl_WordListA "
                     Dim oCmd As New OleDb.OleDbCommand(sSQLArapca, _oConn)
@@ -625,14 +618,12 @@ Partial Public Class frmZenvaLio
                                     If (sWord.IndexOf(" " & oRow("ZenvaLioArapcaLatin").ToString.Substring(nLastIndex, nStartIndex - nLastIndex).Replace("(", "").Replace(")", "").Replace(",", "").Replace("""", "").Replace("{", "").Replace("}", "").Replace(":", "").Replace("...", "").Replace(".", "").Replace("!", "").Replace("?", "").Replace(";", "") & " ", 0, sWord.Length, StringComparison.InvariantCultureIgnoreCase) = -1) Then
                                         sTempWord = oRow("ZenvaLioArapcaLatin").ToString.Substring(nLastIndex, nStartIndex - nLastIndex).Replace("(", "").Replace(")", "").Replace(",", "").Replace("""", "").Replace("{", "").Replace("}", "").Replace(":", "").Replace("...", "").Replace(".", "").Replace("!", "").Replace("?", "").Replace(";", "")
                                         sWord = sWord & " " & sTempWord & " "
-                                        sSQLArapca = ""
                                         sSQLArapca = "Insert Into tbl_WordListA (Words,WordsClear) Values (?,?)"
                                         oCmd = New OleDb.OleDbCommand(sSQLArapca, _oConn)
                                         oCmd.Parameters.AddWithValue("@Words", sTempWord)
                                         oCmd.Parameters.AddWithValue("@WordsClear", If(WordParser(sTempWord), ""))
                                         oCmd.ExecuteReader()
                                         oCmd.Dispose()
-                                        nWordID += 1
                                     End If
                                 End If
 
