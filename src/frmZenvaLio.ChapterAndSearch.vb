@@ -1,5 +1,4 @@
 Partial Public Class frmZenvaLio
-    Inherits System.Windows.Forms.Form
 
     Private Sub trwZenvaLio_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trwZenvaLio.AfterSelect
 

@@ -1,5 +1,4 @@
 Partial Public Class frmZenvaLio
-    Inherits System.Windows.Forms.Form
 
 #Region "Değişken tanımlamaları"
 #End Region

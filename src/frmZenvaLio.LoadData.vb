@@ -3,7 +3,6 @@ Imports System.Data
 Imports System.Threading
 
 Partial Public Class frmZenvaLio
-    Inherits System.Windows.Forms.Form
 
 #Region "Form"
     ''' <summary>

@@ -1,5 +1,4 @@
 Partial Public Class frmZenvaLio
-    Inherits System.Windows.Forms.Form
 
     Private Sub trwZenvaLioArama_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trwZenvaLioArama.AfterSelect
         ' A node whose Tag is 0 is not a chapter, so selecting it leaves the page, caption and

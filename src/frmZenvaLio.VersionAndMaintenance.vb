@@ -1,5 +1,4 @@
 Partial Public Class frmZenvaLio
-    Inherits System.Windows.Forms.Form
 
     Private Sub txtSearchContent_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSearchContent.TextChanged
         If _bFromUpDown Then

@@ -1,7 +1,6 @@
 Imports System.Data
 Imports System.Data.OleDb
 Partial Public Class frmZenvaLio
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Loads the cleared word list into _sWordsArr. With no rows returned, the array is left as it
